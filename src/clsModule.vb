@@ -394,11 +394,6 @@ Public Class clsModule
 #End Region
 
 #Region "Ini (pas objet)"
-    ''' <summary>
-    ''' These are the ANSI entry points. nSize must not exceed the StringBuilder's capacity.
-    ''' </summary>
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
 
 #End Region
 

@@ -818,7 +818,9 @@ Public Class frmMain
     Private Sub NumericActivate(ByVal sender As Object, ByVal e As EventArgs)
         Dim VpText As TextBox = sender
 
-        If IsNumeric(VpText.Text) = False Then
+        ' Mono validates every text box when a form closes, hidden ones included: only a box that
+        ' the user can see is checked.
+        If VpText.Visible AndAlso IsNumeric(VpText.Text) = False Then
             ShowWarning("Valeur numérique requise...")
             VpText.Select()
             VpText.SelectionStart = 0

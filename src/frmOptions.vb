@@ -63,6 +63,14 @@ Public Class frmOptions
 		Next
 	End Sub
 	
+	Private Sub CbarOptionsMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+		' The move starts from the cursor offset inside the form. A press on the bar also arms its
+		' close box: the bar hides when it is clicked, and VisibleChanged then closes the form.
+		VmFormMove = True
+		VmMousePos = New Point(MousePosition.X - Me.Location.X, MousePosition.Y - Me.Location.Y)
+		VmCanClose = True
+	End Sub
+
 	Private Sub CbarOptionsMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 		If VmFormMove Then
 			' VmMousePos is the cursor offset inside the form when the drag began. With the cursor

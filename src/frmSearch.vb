@@ -97,6 +97,13 @@ Public Class frmSearch
 		End If
 	End Sub
 	
+	Private Sub CbarSearchMouseDown(sender As Object, e As MouseEventArgs)
+		' Same as in frmOptions: starts the move and arms the close box.
+		VmFormMove = True
+		VmMousePos = New Point(MousePosition.X - Me.Location.X, MousePosition.Y - Me.Location.Y)
+		VmCanClose = True
+	End Sub
+
 	Private Sub CbarSearchMouseMove(sender As Object, e As MouseEventArgs)
 		If VmFormMove Then
 			Me.Location = New Point(MousePosition.X - VmMousePos.X, MousePosition.Y - VmMousePos.Y)
