@@ -33,8 +33,17 @@ Public Module TestHelpers
     ''' A new database file copied from Vide.dat, with the SQL run on it.
     ''' </summary>
     Public Function NewDatabase(ParamArray VpSql As String()) As String
+        Dim VpPath As String = NewFile()
+        IO.File.Copy(StartupFile("Vide.dat"), VpPath, True)
+        RunSql(VpPath, VpSql)
+        Return VpPath
+    End Function
+
+    ''' <summary>
+    ''' A new SQLite file holding only what the SQL makes.
+    ''' </summary>
+    Public Function NewFile(ParamArray VpSql As String()) As String
         Dim VpPath As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".mdb")
-        IO.File.Copy(StartupFile("Vide.dat"), VpPath)
         RunSql(VpPath, VpSql)
         Return VpPath
     End Function
@@ -149,6 +158,9 @@ Public Class ModalAnswer
                 VpForm.DialogResult = If(Field(VpForm, "msgbox_buttons") = MessageBoxButtons.YesNo, VmAnswer, DialogResult.OK)
             ElseIf VmOther IsNot Nothing Then
                 VmOther(VpForm)
+            Else
+                ' A file dialog keeps the FileName that the test set, as if the user had chosen it.
+                VpForm.DialogResult = DialogResult.Cancel
             End If
         Next
     End Sub
