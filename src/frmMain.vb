@@ -845,7 +845,7 @@ Public Class frmMain
     Private Sub TvwUniteGiveFeedback(ByVal sender As Object, ByVal e As GiveFeedbackEventArgs)
     End Sub
     Private Sub TvwUniteDragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
-        If e.Data.GetFormats(False)(1).IndexOf("TreeNode") > 0 Then
+        If e.Data.GetFormats(False)(0).IndexOf("TreeNode") > 0 Then
             Dim VpSource As TreeNode
             VpSource = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
             ' Same one-level rule as paste. DragOver has already made the node under the cursor

@@ -5,10 +5,18 @@ Public Class StartTests
     Public Sub MainWarnsWhenAFileIsMissing()
         IO.File.Move(StartupFile("MDN.ini"), StartupFile("MDN.ini.bak"))
         Try
-            Using VpAnswer As New ModalAnswer
-                frmMain.Main()
-                Assert.Equal({"Des fichiers nécessaires à l'exécution sont manquants..."}, VpAnswer.Messages)
-            End Using
+            ' Main ends with Application.Exit, which leaves a quit message in its thread's queue: it
+            ' runs on a thread of its own, so that no later test's dialog reads that message.
+            Dim VpMessages As List(Of String) = Nothing
+            Dim VpThread As New Threading.Thread(Sub()
+                                                     Using VpAnswer As New ModalAnswer
+                                                         frmMain.Main()
+                                                         VpMessages = VpAnswer.Messages
+                                                     End Using
+                                                 End Sub)
+            VpThread.Start()
+            VpThread.Join()
+            Assert.Equal({"Des fichiers nécessaires à l'exécution sont manquants..."}, VpMessages)
         Finally
             IO.File.Move(StartupFile("MDN.ini.bak"), StartupFile("MDN.ini"))
         End Try

@@ -127,6 +127,7 @@ Public MustInherit Class FormTest
         For Each VpForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
             VpForm.Dispose()
         Next
+        Application.DoEvents()
         clsModule.CloseConnection(clsModule.VgDB, clsModule.VgDBCommand)
     End Sub
 End Class
@@ -166,6 +167,7 @@ Public Class ModalAnswer
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        VmTimer.Stop()
         VmTimer.Dispose()
     End Sub
 End Class
