@@ -153,14 +153,16 @@ Public Class ModalAnswer
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         For Each VpForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If Not VpForm.Modal OrElse Not VmSeen.Add(VpForm) Then Continue For
+            If Not VpForm.Modal OrElse Not VpForm.Visible Then Continue For
             If VpForm.GetType().Name = "MessageBoxForm" Then
+                If Not VmSeen.Add(VpForm) Then Continue For
                 Messages.Add(Field(VpForm, "msgbox_text"))
                 VpForm.DialogResult = If(Field(VpForm, "msgbox_buttons") = MessageBoxButtons.YesNo, VmAnswer, DialogResult.OK)
             ElseIf VmOther IsNot Nothing Then
-                VmOther(VpForm)
+                If VmSeen.Add(VpForm) Then VmOther(VpForm)
             Else
-                ' A file dialog keeps the FileName that the test set, as if the user had chosen it.
+                ' A file dialog, shown again on each use, keeps the FileName that the test set, as if
+                ' the user had chosen it.
                 VpForm.DialogResult = DialogResult.Cancel
             End If
         Next
