@@ -33,7 +33,7 @@ Public Module Kernel32Profile
         If IO.File.Exists(lpFileName) Then VpData = VpParser.ReadFile(lpFileName, Text.Encoding.UTF8)
         If VpData.Sections(lpApplicationName) Is Nothing Then VpData.Sections.AddSection(lpApplicationName)
         VpData.Sections(lpApplicationName)(lpKeyName) = lpString
-        VpParser.WriteFile(lpFileName, VpData, Text.Encoding.UTF8)
+        VpParser.WriteFile(lpFileName, VpData, New Text.UTF8Encoding(False))
         Return 1
     End Function
 
