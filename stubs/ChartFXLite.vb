@@ -101,7 +101,6 @@ Namespace Global.SoftwareFX.ChartFX.Lite
                     VpG.DrawString(SerLeg(VpS), Font, Brushes.Black, VpArea.Right + 22, VpY)
                 Next
             End If
-            VpG.DrawString(AxisY.Title.Text, Font, Brushes.Black, 2, 2)
             If VpArea.Width <= 0 Or VpArea.Height <= 0 Then Exit Sub
 
             Select Case Gallery
@@ -125,6 +124,7 @@ Namespace Global.SoftwareFX.ChartFX.Lite
                     Next
                 Case Else
                     ' Bars and lines share a vertical scale that always holds zero.
+                    VpG.DrawString(AxisY.Title.Text, Font, Brushes.Black, 2, 2)
                     Dim VpMin As Double = 0, VpMax As Double = 0
                     For Each VpV As Double In VmValues
                         VpMin = Math.Min(VpMin, VpV)

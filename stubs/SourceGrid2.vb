@@ -382,7 +382,8 @@ Namespace Global.SourceGrid2
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
             MyBase.OnDoubleClick(e)
-            Dim VpPosition As Position = HitTest(PointToClient(MousePosition))
+            ' A double-click is on the cell of the mouse-down that started it.
+            Dim VpPosition As Position = VmFocus
             If VpPosition Is Nothing Then Exit Sub
             For Each VpBehavior As BehaviorModels.IBehaviorModel In GetCell(VpPosition).Behaviors.ToArray()
                 VpBehavior.OnDoubleClick(New PositionEventArgs(VpPosition))
