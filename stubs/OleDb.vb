@@ -11,9 +11,26 @@ Namespace Global.System.Data.OleDb
         Public Shared ReadOnly Columns As New Guid("c8b52214-5cf3-11ce-ade5-00aa0044773d")
     End Class
 
+    ''' <summary>
+    ''' Jet's UCase, which unlike SQLite's upper() also raises accented letters.
+    ''' </summary>
+    <SqliteFunction(Name:="UCase", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Public Class UCaseFunction
+        Inherits SqliteFunction
+
+        Public Overrides Function Invoke(ByVal VpArgs As Object()) As Object
+            If IsDBNull(VpArgs(0)) Then Return VpArgs(0)
+            Return Convert.ToString(VpArgs(0)).ToUpper()
+        End Function
+    End Class
+
     Public Class OleDbConnection
         Implements IDisposable
         Private VmSqlite As SqliteConnection
+
+        Shared Sub New()
+            SqliteFunction.RegisterFunction(GetType(UCaseFunction))
+        End Sub
 
         ''' <summary>
         ''' The file is the last "Data Source=" value: the import passes a string that holds it twice.
@@ -106,11 +123,11 @@ Namespace Global.System.Data.OleDb
         Public ReadOnly Parameters As New OleDbParameterCollection
 
         ''' <summary>
-        ''' Turns the Jet forms that SQLite lacks into SQLite's own, and binds the parameters.
+        ''' Turns the Jet forms that SQLite lacks into SQLite's own (UCase is a function of its own,
+        ''' above), and binds the parameters.
         ''' </summary>
         Private Function Prepare() As SqliteCommand
             Dim VpSql As String = Regex.Replace(CommandText, "\bDelete\s+\*\s+From\b", "Delete From", RegexOptions.IgnoreCase)
-            VpSql = Regex.Replace(VpSql, "\bUCase\(", "upper(", RegexOptions.IgnoreCase)
             VpSql = Regex.Replace(VpSql, "\bCStr\(", "(''||", RegexOptions.IgnoreCase)
             Dim VpCommand As New SqliteCommand(VpSql, Connection.Sqlite)
             For Each VpValue As Object In Parameters.VmValues

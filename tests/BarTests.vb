@@ -11,6 +11,11 @@ Public Class BarTests
         CallPrivate(VpBar, "OnMouseClick", VpArgs)
     End Sub
 
+    Private Shared Sub ClickCloseBox(ByVal VpBar As Control)
+        Dim VpBox As Rectangle = VpBar.GetType().GetProperty("CloseBox", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(VpBar)
+        ClickBar(VpBar, New Point(VpBox.X + 2, VpBox.Y + 2))
+    End Sub
+
     <Fact>
     Public Sub AClickOnAnEnabledBarButtonRunsItsHandler()
         Dim VpMain As frmMain = OpenMain(SampleDatabase({{"Maths", 1, 0}}, {{1, 12, 1}}))
@@ -32,12 +37,19 @@ Public Class BarTests
         VpMain.Show()
         Using New ModalAnswer(VpOther:=Sub(VpForm)
                                            frmOptions.VgSettings.MonNom = "Marie Curie"
-                                           Dim VpBar As Control = Field(VpForm, "cbarOptions")
-                                           Dim VpBox As Rectangle = VpBar.GetType().GetProperty("CloseBox", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(VpBar)
-                                           ClickBar(VpBar, New Point(VpBox.X + 2, VpBox.Y + 2))
+                                           ClickCloseBox(Field(VpForm, "cbarOptions"))
                                        End Sub)
             CType(Field(VpMain, "mnuOptions"), ToolStripMenuItem).PerformClick()
         End Using
         Assert.Contains("MonNom = Marie Curie", IO.File.ReadAllText(StartupFile("MDN.ini")))
+    End Sub
+
+    <Fact>
+    Public Sub TheSearchCloseBoxClosesTheWindow()
+        Dim VpMain As frmMain = OpenMain(NewDatabase())
+        CType(Field(VpMain, "mnuFind"), ToolStripMenuItem).PerformClick()
+        Dim VpSearch As frmSearch = Application.OpenForms.OfType(Of frmSearch).Single()
+        ClickCloseBox(Field(VpSearch, "cbarSearch"))
+        Assert.True(VpSearch.IsDisposed)
     End Sub
 End Class
