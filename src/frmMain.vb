@@ -489,9 +489,8 @@ Public Class frmMain
                 Do While .Read
                     Try 'Ajout d'une nouvelle matière
                         ' The coefficient is copied as read from the source file, with a decimal
-                        ' point as in the other inserts. If this insert
-                        ' fails, the Catch inserts the subject with coefficient 1 and Type 1
-                        ' instead.
+                        ' point as in the other inserts. If this insert fails, the Catch inserts
+                        ' the subject with coefficient 1 and Type 1 instead.
                         VgDBCommand.CommandText = "Insert Into Matieres (RefId, Label, Code, Coeff) Values (" & VpBlocId & ", '" & .GetString(0).Replace("'", "''") & "', '', " & .GetValue(1).ToString.Replace(",", ".") & ")"
                         VgDBCommand.ExecuteNonQuery()
                     Catch
