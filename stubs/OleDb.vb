@@ -119,7 +119,7 @@ Namespace Global.System.Data.OleDb
         Implements IDisposable
         Public CommandText As String
         Public CommandType As CommandType = CommandType.Text
-        Public Connection As OleDbConnection
+        Friend Connection As OleDbConnection
         Public ReadOnly Parameters As New OleDbParameterCollection
 
         ''' <summary>
