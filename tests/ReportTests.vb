@@ -16,18 +16,25 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>
-    ''' Runs Outils > Génération bulletin Excel and returns what the Excel stand-in printed.
+    ''' Runs the action and returns what it printed to standard output.
     ''' </summary>
-    Private Function Report() As String
+    Private Shared Function Printed(ByVal VpAction As Action) As String
         Dim VpOut As New IO.StringWriter
         Dim VpConsole As IO.TextWriter = Console.Out
         Console.SetOut(VpOut)
         Try
-            CType(Field(VmMain, "mnuExcelGen"), ToolStripMenuItem).PerformClick()
+            VpAction()
         Finally
             Console.SetOut(VpConsole)
         End Try
-        Return VpOut.ToString().Replace(vbTab, ",").Replace(vbCrLf, "|").Replace(vbLf, "|")
+        Return VpOut.ToString()
+    End Function
+
+    ''' <summary>
+    ''' Runs Outils > Génération bulletin Excel and returns what the Excel stand-in printed.
+    ''' </summary>
+    Private Function Report() As String
+        Return Printed(Sub() CType(Field(VmMain, "mnuExcelGen"), ToolStripMenuItem).PerformClick()).Replace(vbTab, ",").Replace(vbCrLf, "|").Replace(vbLf, "|")
     End Function
 
     <Fact>
@@ -72,14 +79,6 @@ Public Class ReportTests
             Assert.Equal(If(VpAnswer = DialogResult.OK, "/tmp/dossier-maths", ""), CType(Field(VmMain, "txtFolder"), TextBox).Text)
         Next
         Raise(VmMain, "BtUpdateActivate")
-        Dim VpOut As New IO.StringWriter
-        Dim VpConsole As IO.TextWriter = Console.Out
-        Console.SetOut(VpOut)
-        Try
-            Raise(VmMain, "MnuExploreActivate")
-        Finally
-            Console.SetOut(VpConsole)
-        End Try
-        Assert.Equal("Explore /tmp/dossier-maths", VpOut.ToString().Trim())
+        Assert.Equal("Explore /tmp/dossier-maths", Printed(Sub() Raise(VmMain, "MnuExploreActivate")).Trim())
     End Sub
 End Class

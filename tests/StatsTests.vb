@@ -9,9 +9,10 @@ Public Class StatsTests
     ''' Opens the statistics window on subjects A (coefficient 2, one mark of 12 with its copy
     ''' handed back) and B (coefficient 3, marks 13 and 15), each mark corrected in 4 days.
     ''' </summary>
-    Private Sub OpenStats(Optional ByVal VpMore As String = Nothing)
+    Private Sub OpenStats(ParamArray VpMore As String())
         VmPath = SampleDatabase({{"A", 2, 0}, {"B", 3, 0}}, {{1, 12, 1}, {2, 13, 1}, {2, 15, 1}})
-        RunSql(VmPath, "Update Notes Set Copie = 1 Where Id = 1", If(VpMore, "Select 1"))
+        RunSql(VmPath, "Update Notes Set Copie = 1 Where Id = 1")
+        RunSql(VmPath, VpMore)
         VmMain = OpenMain(VmPath)
         Using New ModalAnswer
             CType(Field(VmMain, "mnuStats"), ToolStripMenuItem).PerformClick()
