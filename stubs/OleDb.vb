@@ -24,12 +24,26 @@ Namespace Global.System.Data.OleDb
         End Function
     End Class
 
+    ''' <summary>
+    ''' Jet's CStr, which writes a number with the current culture (a decimal comma in French).
+    ''' </summary>
+    <SqliteFunction(Name:="CStr", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Public Class CStrFunction
+        Inherits SqliteFunction
+
+        Public Overrides Function Invoke(ByVal VpArgs As Object()) As Object
+            If IsDBNull(VpArgs(0)) Then Return VpArgs(0)
+            Return Convert.ToString(VpArgs(0))
+        End Function
+    End Class
+
     Public Class OleDbConnection
         Implements IDisposable
         Private VmSqlite As SqliteConnection
 
         Shared Sub New()
             SqliteFunction.RegisterFunction(GetType(UCaseFunction))
+            SqliteFunction.RegisterFunction(GetType(CStrFunction))
         End Sub
 
         ''' <summary>
@@ -123,12 +137,11 @@ Namespace Global.System.Data.OleDb
         Public ReadOnly Parameters As New OleDbParameterCollection
 
         ''' <summary>
-        ''' Turns the Jet forms that SQLite lacks into SQLite's own (UCase is a function of its own,
-        ''' above), and binds the parameters.
+        ''' Turns the Jet forms that SQLite lacks into SQLite's own (UCase and CStr are functions
+        ''' of their own, above), and binds the parameters.
         ''' </summary>
         Private Function Prepare() As SqliteCommand
             Dim VpSql As String = Regex.Replace(CommandText, "\bDelete\s+\*\s+From\b", "Delete From", RegexOptions.IgnoreCase)
-            VpSql = Regex.Replace(VpSql, "\bCStr\(", "(''||", RegexOptions.IgnoreCase)
             Dim VpCommand As New SqliteCommand(VpSql, Connection.Sqlite)
             For Each VpValue As Object In Parameters.VmValues
                 VpCommand.Parameters.Add(New SqliteParameter With {.Value = VpValue})

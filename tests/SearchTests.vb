@@ -5,11 +5,11 @@ Public Class SearchTests
     Private VmSearch As frmSearch
 
     ''' <summary>
-    ''' Opens the search window on subjects Maths (marks E1 "Remarque 1", E2 "Remarque 2") and
-    ''' Physique (E3 "Très bien, élève sérieux").
+    ''' Opens the search window on subjects Maths (marks E1 of 12,5 "Remarque 1", E2 of 15
+    ''' "Remarque 2") and Physique (E3 of 16 "Très bien, élève sérieux").
     ''' </summary>
     Private Sub OpenSearch()
-        Dim VpPath As String = SampleDatabase({{"Maths", 1, 0}, {"Physique", 1, 0}}, {{1, 12, 1}, {1, 14, 1}, {2, 16, 1}})
+        Dim VpPath As String = SampleDatabase({{"Maths", 1, 0}, {"Physique", 1, 0}}, {{1, 12.5, 1}, {1, 15, 1}, {2, 16, 1}})
         RunSql(VpPath, "Update Notes Set Commentaire = 'Très bien, élève sérieux' Where Id = 3")
         VmMain = OpenMain(VpPath)
         CType(Field(VmMain, "mnuFind"), ToolStripMenuItem).PerformClick()
@@ -44,9 +44,14 @@ Public Class SearchTests
     End Sub
 
     <Fact>
-    Public Sub ASubjectSearchListsItsMarks()
+    Public Sub ASubjectOrMarkValueSearchListsItsMarks()
         OpenSearch()
         Assert.Equal("Très bien, élève sérieux", Search(4, "phys"))
+        Using New ModalAnswer
+            Assert.Equal("Remarque 1", Search(1, "12,5"))
+            Assert.Equal("Maths=True|Physique=False", Checked())
+            Assert.Equal("Remarque 2", Search(1, "15"))
+        End Using
     End Sub
 
     <Fact>
