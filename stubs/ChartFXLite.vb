@@ -83,6 +83,13 @@ Namespace Global.SoftwareFX.ChartFX.Lite
             End Set
         End Property
 
+        ''' <summary>
+        ''' A value that is NaN or infinite is left out of the scale and of the pie, and not drawn.
+        ''' </summary>
+        Private Shared Function IsFinite(ByVal VpValue As Double) As Boolean
+            Return Not Double.IsNaN(VpValue) And Not Double.IsInfinity(VpValue)
+        End Function
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
             Dim VpSeries As Integer = VmValues.GetLength(0)
@@ -108,13 +115,14 @@ Namespace Global.SoftwareFX.ChartFX.Lite
                     ' A slice per value of the first series, in proportion to the total.
                     Dim VpTotal As Double = 0
                     For VpP As Integer = 0 To VpPoints - 1
-                        VpTotal += Math.Abs(VmValues(0, VpP))
+                        If IsFinite(VmValues(0, VpP)) Then VpTotal += Math.Abs(VmValues(0, VpP))
                     Next
                     If VpTotal = 0 Then Exit Sub
                     Dim VpSide As Integer = Math.Min(VpArea.Width, VpArea.Height)
                     Dim VpPie As New Rectangle(VpArea.X + (VpArea.Width - VpSide) \ 2, VpArea.Y, VpSide, VpSide)
                     Dim VpStart As Single = -90
                     For VpP As Integer = 0 To VpPoints - 1
+                        If Not IsFinite(VmValues(0, VpP)) Then Continue For
                         Dim VpSweep As Single = CSng(360 * Math.Abs(VmValues(0, VpP)) / VpTotal)
                         Using VpBrush As New SolidBrush(VmColors(VpP Mod VmColors.Length))
                             VpG.FillPie(VpBrush, VpPie, VpStart, VpSweep)
@@ -127,6 +135,7 @@ Namespace Global.SoftwareFX.ChartFX.Lite
                     VpG.DrawString(AxisY.Title.Text, Font, Brushes.Black, 2, 2)
                     Dim VpMin As Double = 0, VpMax As Double = 0
                     For Each VpV As Double In VmValues
+                        If Not IsFinite(VpV) Then Continue For
                         VpMin = Math.Min(VpMin, VpV)
                         VpMax = Math.Max(VpMax, VpV)
                     Next
@@ -142,6 +151,7 @@ Namespace Global.SoftwareFX.ChartFX.Lite
                         Dim VpWidth As Single = CSng(VpArea.Width / (VpSeries * VpPoints))
                         For VpS As Integer = 0 To VpSeries - 1
                             For VpP As Integer = 0 To VpPoints - 1
+                                If Not IsFinite(VmValues(VpS, VpP)) Then Continue For
                                 Dim VpTop As Integer = VpArea.Bottom - CInt((Math.Max(VmValues(VpS, VpP), 0) - VpMin) * VpScale)
                                 Dim VpBottom As Integer = VpArea.Bottom - CInt((Math.Min(VmValues(VpS, VpP), 0) - VpMin) * VpScale)
                                 Using VpBrush As New SolidBrush(VmColors(VpS Mod VmColors.Length))
@@ -150,15 +160,17 @@ Namespace Global.SoftwareFX.ChartFX.Lite
                             Next
                         Next
                     Else
-                        ' A line through the values of each series.
+                        ' A line through the finite values of each series.
                         If VpPoints < 2 Then Exit Sub
                         For VpS As Integer = 0 To VpSeries - 1
-                            Dim VpLine(VpPoints - 1) As PointF
+                            Dim VpLine As New List(Of PointF)
                             For VpP As Integer = 0 To VpPoints - 1
-                                VpLine(VpP) = New PointF(CSng(VpArea.Left + VpP * VpArea.Width / (VpPoints - 1)), CSng(VpArea.Bottom - (VmValues(VpS, VpP) - VpMin) * VpScale))
+                                If Not IsFinite(VmValues(VpS, VpP)) Then Continue For
+                                VpLine.Add(New PointF(CSng(VpArea.Left + VpP * VpArea.Width / (VpPoints - 1)), CSng(VpArea.Bottom - (VmValues(VpS, VpP) - VpMin) * VpScale)))
                             Next
+                            If VpLine.Count < 2 Then Continue For
                             Using VpPen As New Pen(VmColors(VpS Mod VmColors.Length), 2)
-                                VpG.DrawLines(VpPen, VpLine)
+                                VpG.DrawLines(VpPen, VpLine.ToArray())
                             End Using
                         Next
                     End If

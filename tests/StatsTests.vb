@@ -95,6 +95,19 @@ Public Class StatsTests
     End Sub
 
     <Fact>
+    Public Sub EachChartIsDrawnWhenAContributionIsNotANumber()
+        OpenStats("Update Matieres Set Type = 1 Where Id = 2")
+        Dim VpChart As SoftwareFX.ChartFX.Lite.Chart = Field(VmStats, "chartCoeffs")
+        Assert.Equal("-Infinity", VpChart.Value(0, 0).ToString(Globalization.CultureInfo.InvariantCulture))
+        For VpType As Integer = 0 To 2
+            CType(Field(VmStats, "cboGraphType"), ComboBox).SelectedIndex = VpType
+            Using VpBitmap As New Bitmap(VpChart.Width, VpChart.Height)
+                VpChart.DrawToBitmap(VpBitmap, New Rectangle(Point.Empty, VpChart.Size))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub CodesReplaceNamesWhenAsked()
         OpenStats()
         Dim VpCheck As CheckBox = Field(VmStats, "chkNomCode")
