@@ -327,6 +327,7 @@ Partial Public Class frmStats
 		Me.cbarAdv.AddRemoveButtonsVisible = False
 		Me.cbarAdv.Closable = False
 		Me.cbarAdv.Controls.Add(Me.pnlAdv)
+		Me.cbarAdv.Dock = System.Windows.Forms.DockStyle.Right
 		Me.cbarAdv.DrawActionsButton = False
 		Me.cbarAdv.Flow = TD.SandBar.ToolBarLayout.Horizontal
 		Me.cbarAdv.Font = New System.Drawing.Font("Arial", 11.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -88,7 +88,7 @@ Partial Public Class frmStats
 				LpList.Add(CType(grdGlobal.Item(Li, 2).Value, Single))
 			End If
 		Next
-		LpSigma /= grdGlobal.RowsCount - 1
+		LpSigma /= LpList.Count
 		LpList.Sort()
 
 		Dim LpQ(2) As Single
@@ -304,7 +304,7 @@ Partial Public Class frmStats
 	Private Sub CellValidated(ByVal sender As Object, ByVal e As CellEventArgs)
 
 		Calc()
-		LoadGraphs()
+		LoadGraphs(cboGraphType.SelectedIndex)
 
 	End Sub
 

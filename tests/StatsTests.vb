@@ -60,6 +60,16 @@ Public Class StatsTests
         OpenStats()
         Assert.Equal("Matière,Coefficient,Moyenne obtenue,Type matière|A,2,12,Standard|B,3,14,Standard", Grid())
         Assert.Equal("13,20|1,020|13,00|2,00|4 jours|3|33,3 %", Figures())
+        Dim VpDetails As Control = Field(VmStats, "cbarAdv")
+        VmStats.Width += 50
+        Assert.Equal(VmStats.ClientSize.Width, VpDetails.Right)
+        Assert.Equal(VpDetails.Width, CType(Field(VmStats, "splitV"), Splitter).SplitPosition)
+    End Sub
+
+    <Fact>
+    Public Sub AnAbsoluteBonusIsLeftOutOfTheSpread()
+        OpenStats("Insert Into Matieres (RefId, Label, Code, Coeff, Type) Values (1, 'C', 'C3', 0.5, 2)", "Insert Into Notes (RefId, Label, Value, Coeff, Date, DateR) Values (3, 'E', 2, 1, '', '')")
+        Assert.StartsWith("14,20|1,562|13,00|2,00|", Figures())
     End Sub
 
     <Fact>
@@ -75,8 +85,10 @@ Public Class StatsTests
     <Fact>
     Public Sub EditingTheGridRecomputesAndRefusesAText()
         OpenStats()
+        CType(Field(VmStats, "cboGraphType"), ComboBox).SelectedIndex = 1
         EditCell(1, 1, "1")
         Assert.Equal("13,50", CType(Field(VmStats, "txtGenerale"), TextBox).Text)
+        Assert.Equal("1,00;3,00", ChartValues(1, 2))
         EditCell(2, 2, "dix")
         Assert.Equal("14", Convert.ToString(VmStats.grdGlobal(2, 2).Value))
         Assert.Equal("13,50", CType(Field(VmStats, "txtGenerale"), TextBox).Text)
