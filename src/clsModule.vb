@@ -123,8 +123,10 @@ Public Class clsModule
     ' Retourne (simplement et efficacement) l'id max pour la table "VpTable".
     Public Shared Function GetLastId(ByVal VpTable As String, ByVal VpDBCommand As OleDbCommand) As Integer
         ' VpTable is pasted into the SQL text, so it must be one of the program's own table names.
+        ' An empty table has no maximum (a database null) and gives 0.
         VpDBCommand.CommandText = "Select Max(Id) From " & VpTable
-        GetLastId = CInt(VpDBCommand.ExecuteScalar())
+        Dim VpMax As Object = VpDBCommand.ExecuteScalar()
+        GetLastId = If(IsDBNull(VpMax), 0, CInt(VpMax))
     End Function
 
     ' Méthode de classe pour clsUnite

@@ -402,7 +402,7 @@ Public Class frmMain
 
     Private Sub MnuLoadActivate(ByVal sender As Object, ByVal e As EventArgs)
         Dim VpAlready As Boolean = False
-        dlgOpen.ShowDialog()
+        If dlgOpen.ShowDialog() <> DialogResult.OK Then Exit Sub
         If dlgOpen.FileName <> "" Then
             ShowStatus(statusItem, "Chargement de " & dlgOpen.FileName & "...")
             For VpI As Integer = 2 To 5
@@ -433,7 +433,7 @@ Public Class frmMain
     End Sub
 
     Private Sub MnuNewActivate(ByVal sender As Object, ByVal e As EventArgs)
-        dlgSave.ShowDialog()
+        If dlgSave.ShowDialog() <> DialogResult.OK Then Exit Sub
         If dlgSave.FileName <> "" Then
             ' The existing file is overwritten with the empty template.
             IO.File.Copy(Application.StartupPath & "\Vide.dat", dlgSave.FileName, True)
@@ -456,7 +456,7 @@ Public Class frmMain
             Exit Sub
         End If
 
-        dlgOpen.ShowDialog()
+        If dlgOpen.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         For Each VpFile As String In dlgOpen.FileNames
             Dim VpInfos As clsRunInfo
@@ -466,7 +466,8 @@ Public Class frmMain
             'Verification de la validité...
             If VpInfos.Version = EgVersion.Unknown Or VpInfos.Version = EgVersion.MDN_2005 Or VpInfos.Version = EgVersion.MDN_2005b Then
                 ShowWarning("Format non adapté à l'importation.")
-                Exit Sub
+                CloseConnection(VpDBSec, VpDBCommandSec)
+                Exit For
             End If
 
             'Création d'une période
@@ -849,8 +850,8 @@ Public Class frmMain
             Dim VpSource As TreeNode
             VpSource = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
             ' Same one-level rule as paste. DragOver has already made the node under the cursor
-            ' the selected node.
-            If VpSource.ImageIndex - 1 <> tvwUnite.SelectedNode.ImageIndex Then
+            ' the selected node, Nothing over a blank area.
+            If tvwUnite.SelectedNode Is Nothing OrElse VpSource.ImageIndex - 1 <> tvwUnite.SelectedNode.ImageIndex Then
                 ShowWarning("Ce type de déplacement est impossible !")
             Else
                 Deplace(VpSource)
@@ -904,6 +905,10 @@ Public Class frmMain
     Private Sub MnuPasteActivate(ByVal sender As Object, ByVal e As EventArgs)
         If VmClipBoard.VmCut = True Then
             Deplace(VmClipBoard.VmNode)
+            ' A cut node is pasted once: the clipboard is emptied and paste disabled.
+            VmClipBoard.VmNode = Nothing
+            mnuPaste.Enabled = False
+            cmnuPaste.Enabled = False
         Else
             ' A subject is pasted directly with its marks. For higher levels the user chooses
             ' whether subjects are included.

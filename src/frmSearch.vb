@@ -46,16 +46,19 @@ Public Class frmSearch
 			VgDBCommand.Parameters.AddWithValue("@Find", txtFind.Text.ToUpper)
 			VgDBReader = VgDBCommand.ExecuteReader()
 			With VgDBReader
-				Do While .Read
-					lstResult.Items.Add(.GetString(0))
-					VmIds(0, VpResultCount) = .GetInt32(1)
-					VmIds(1, VpResultCount) = .GetInt32(2)
-					ReDim Preserve VmIds(1, VmIds.GetUpperBound(1) + 1)
-					' Nodes are collected here and checked only after the reader closes.
-					if chkSelectMat.Checked then VpNoeudsSelect.Add(VmOwner.GetNodeByTag(VmIds(1, VpResultCount), EgTreeTypes.Matiere, false, Nothing))
-					VpResultCount += 1
-				Loop
-				.Close()
+				Try
+					Do While .Read
+						lstResult.Items.Add(.GetString(0))
+						VmIds(0, VpResultCount) = .GetInt32(1)
+						VmIds(1, VpResultCount) = .GetInt32(2)
+						ReDim Preserve VmIds(1, VmIds.GetUpperBound(1) + 1)
+						' Nodes are collected here and checked only after the reader closes.
+						if chkSelectMat.Checked then VpNoeudsSelect.Add(VmOwner.GetNodeByTag(VmIds(1, VpResultCount), EgTreeTypes.Matiere, false, Nothing))
+						VpResultCount += 1
+					Loop
+				Finally
+					.Close()
+				End Try
 			End With
 			VgDBCommand.Parameters.Clear()
 			If VpResultCount = 0 Then

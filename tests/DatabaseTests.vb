@@ -30,6 +30,11 @@ Public Class DatabaseTests
         Assert.Equal("Annees,Blocs,Matieres,Notes,Periodes", Query(VpPath, "Select group_concat(name) From (Select name From sqlite_master Where type = 'table' And name <> 'sqlite_sequence' Order By name)"))
         Assert.Equal("Tout", VpMain.tvwUnite.Nodes(0).Text)
         Assert.True(Field(VpMain, "mnuStats").Enabled And Field(VpMain, "mnuFind").Enabled And Field(VpMain, "mnuExcelGen").Enabled)
+        RunSql(VpPath, "Insert Into Annees (Label) Values ('2026')")
+        Using New ModalAnswer(DialogResult.No)
+            Field(VpMain, "mnuNew").PerformClick()
+        End Using
+        Assert.Equal("1", Query(VpPath, "Select Count(*) From Annees"))
     End Sub
 
     <Fact>
@@ -45,6 +50,11 @@ Public Class DatabaseTests
         End Using
         Assert.Equal("A(T1(Lettres(Latin))|T2)|B", NodeTexts(VpMain.tvwUnite.Nodes(0)))
         Assert.Equal(VpPath, Field(VpMain, "mnuRecent1").Tag)
+        Field(VpMain, "dlgOpen").FileName = NewDatabase()
+        Using New ModalAnswer(DialogResult.No)
+            Field(VpMain, "mnuLoad").PerformClick()
+        End Using
+        Assert.Equal("A(T1(Lettres(Latin))|T2)|B", NodeTexts(VpMain.tvwUnite.Nodes(0)))
     End Sub
 
     <Fact>

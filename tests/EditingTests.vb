@@ -53,6 +53,7 @@ Public Class EditingTests
     Public Sub EachLevelAddsTheNextOne()
         VmPath = NewDatabase()
         VmMain = OpenMain(VmPath)
+        Assert.Equal(0, clsModule.GetLastId("Annees", clsModule.VgDBCommand))
         Dim VpItems As String() = {"mnuAddYear", "mnuAddPeriode", "mnuAddBloc", "mnuAddMat"}
         Dim VpNode As TreeNode = VmMain.tvwUnite.Nodes(0)
         For Each VpItem As String In VpItems
@@ -200,8 +201,11 @@ Public Class EditingTests
         Assert.Equal("6,3,6,6", Query(VmPath, "Select (Select Count(*) From Blocs), (Select Count(*) From Periodes), (Select Count(*) From Matieres), (Select Count(*) From Notes)"))
     End Sub
 
+    ''' <summary>
+    ''' Drags the node onto the target node, or onto the blank foot of the tree when it is Nothing.
+    ''' </summary>
     Private Sub DragOnto(ByVal VpSource As TreeNode, ByVal VpTarget As TreeNode)
-        Dim VpPoint As Point = VmMain.tvwUnite.PointToScreen(New Point(VpTarget.Bounds.X + 2, VpTarget.Bounds.Y + 2))
+        Dim VpPoint As Point = VmMain.tvwUnite.PointToScreen(If(VpTarget Is Nothing, New Point(2, VmMain.tvwUnite.ClientSize.Height - 2), New Point(VpTarget.Bounds.X + 2, VpTarget.Bounds.Y + 2)))
         Dim VpArgs As New DragEventArgs(New DataObject(VpSource), 0, VpPoint.X, VpPoint.Y, DragDropEffects.Move, DragDropEffects.Move)
         CallPrivate(VmMain, "TvwUniteDragOver", VmMain.tvwUnite, VpArgs)
         CallPrivate(VmMain, "TvwUniteDragDrop", VmMain.tvwUnite, VpArgs)
@@ -215,7 +219,8 @@ Public Class EditingTests
         Assert.Equal("2", Query(VmPath, "Select RefId From Matieres Where Label = 'Physique'"))
         Using VpAnswer As New ModalAnswer
             DragOnto(Node("2026/T1/Sciences/Maths"), Node("2026/T1"))
-            Assert.Equal({"Ce type de déplacement est impossible !"}, VpAnswer.Messages)
+            DragOnto(Node("2026/T1/Sciences/Maths"), Nothing)
+            Assert.Equal({"Ce type de déplacement est impossible !", "Ce type de déplacement est impossible !"}, VpAnswer.Messages)
         End Using
         Assert.Equal("1", Query(VmPath, "Select RefId From Matieres Where Label = 'Maths'"))
     End Sub

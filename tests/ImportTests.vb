@@ -2,15 +2,15 @@ Public Class ImportTests
     Inherits FormTest
 
     ''' <summary>
-    ''' Imports the file under the node at that path of the tree (empty: the root) and returns the
+    ''' Imports the file under the node (the dialog cancelled when VpAnswer is No) and returns the
     ''' messages shown.
     ''' </summary>
-    Private Shared Function Import(ByVal VpMain As frmMain, ByVal VpFile As String, ByVal VpNode As TreeNode) As List(Of String)
+    Private Shared Function Import(ByVal VpMain As frmMain, ByVal VpFile As String, ByVal VpNode As TreeNode, Optional ByVal VpAnswer As DialogResult = DialogResult.Yes) As List(Of String)
         VpMain.tvwUnite.SelectedNode = VpNode
         Field(VpMain, "dlgOpen").FileName = VpFile
-        Using VpAnswer As New ModalAnswer
+        Using VpModal As New ModalAnswer(VpAnswer)
             CType(Field(VpMain, "mnuImport"), ToolStripMenuItem).PerformClick()
-            Return VpAnswer.Messages
+            Return VpModal.Messages
         End Using
     End Function
 
@@ -23,6 +23,7 @@ Public Class ImportTests
         Dim VpFile As String = NewFile("Create Table Donnees (Matieres Text, Coefficient Real, Note Real, CoeffNote Real)",
                                        "Insert Into Donnees Values ('Maths', 1.5, 12, 1), ('Maths', 1.5, 14.5, 2), ('Anglais', 1, 9, 1)")
         Assert.Empty(Import(VpMain, VpFile, VpMain.tvwUnite.Nodes(0).Nodes(0)))
+        Import(VpMain, VpFile, VpMain.tvwUnite.Nodes(0).Nodes(0), DialogResult.No)
         Assert.Equal("2026(" & VpFile & "(*Nouveau Bloc*(Anglais|Maths)))", NodeTexts(VpMain.tvwUnite.Nodes(0)))
         Assert.Equal("Maths:1.5:0:12.0/1.0/0// 14.5/2.0/0// ; Anglais:1.0:0:9.0/1.0/0//", Query(VpPath, VmSubjects))
     End Sub

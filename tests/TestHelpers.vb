@@ -8,7 +8,7 @@ Imports Mono.Data.Sqlite
 ''' databases from Vide.dat, and answer the modal boxes that the code opens.
 ''' </summary>
 Public Module TestHelpers
-    Private Const VmAll As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
+    Friend Const VmAll As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public
 
     Public Function StartupFile(ByVal VpName As String) As String
         Return IO.Path.Combine(Application.StartupPath, VpName)
@@ -134,7 +134,7 @@ End Class
 
 ''' <summary>
 ''' While it lives, a timer reads and answers each message box (VpAnswer where it asks a question,
-''' OK otherwise) and hands any other modal window to VpOther.
+''' OK otherwise) and file dialog, and hands any other modal window to VpOther.
 ''' </summary>
 Public Class ModalAnswer
     Implements IDisposable
@@ -161,9 +161,15 @@ Public Class ModalAnswer
             ElseIf VmOther IsNot Nothing Then
                 If VmSeen.Add(VpForm) Then VmOther(VpForm)
             Else
-                ' A file dialog, shown again on each use, keeps the FileName that the test set, as if
-                ' the user had chosen it.
-                VpForm.DialogResult = DialogResult.Cancel
+                ' A file dialog, shown again on each use, chooses the FileName that the test set with
+                ' its Open or Save button; a No answer cancels it.
+                Dim VpDialog As FileDialog = Field(VpForm, "owner")
+                If VmAnswer = DialogResult.No Then
+                    VpForm.DialogResult = DialogResult.Cancel
+                Else
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", VmAll).GetValue(VpDialog), ComboBox).Text = VpDialog.FileName
+                    GetType(FileDialog).GetMethod("OnClickOpenSaveButton", VmAll).Invoke(VpDialog, {Nothing, EventArgs.Empty})
+                End If
             End If
         Next
     End Sub
