@@ -8,12 +8,11 @@ Public Class clsRunInfo
 
     Public Sub New(ByVal VpDB As OleDbConnection)
         'Regardons si c'est le MDN 2005, MDN2003 ou le MDN v1 qui est ouvert
-        Dim VlSchemaTable1, VlSchemaTable As DataTable
+        Dim VlSchemaTable As DataTable
         ' Only user tables are listed, so system tables and views do not affect the row count that
         ' picks the version.
-        VlSchemaTable1 = VpDB.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
-        VlSchemaTable = VlSchemaTable1
-        Select Case VlSchemaTable1.Rows.Count
+        VlSchemaTable = VpDB.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+        Select Case VlSchemaTable.Rows.Count
             Case 1
                 ' Column 2 of the schema row is the table name. These checks read the first rows
                 ' in turn, so they depend on the order in which the tables come back.

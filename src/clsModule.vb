@@ -86,8 +86,8 @@ Public Class clsModule
         If VpTab Is Nothing Then
             Return False
         End If
-        For VgCpt As Integer = 0 To VpTab.Length - 1
-            If VpTab(VgCpt) = VpValue Then
+        For VtCpt As Integer = 0 To VpTab.Length - 1
+            If VpTab(VtCpt) = VpValue Then
                 Return True
             End If
         Next
@@ -125,8 +125,8 @@ Public Class clsModule
         ' VpTable is pasted into the SQL text, so it must be one of the program's own table names.
         ' An empty table has no maximum (a database null) and gives 0.
         VpDBCommand.CommandText = "Select Max(Id) From " & VpTable
-        Dim VpMax As Object = VpDBCommand.ExecuteScalar()
-        GetLastId = If(IsDBNull(VpMax), 0, CInt(VpMax))
+        Dim VtMax As Object = VpDBCommand.ExecuteScalar()
+        GetLastId = If(IsDBNull(VtMax), 0, CInt(VtMax))
     End Function
 
     ' Méthode de classe pour clsUnite
