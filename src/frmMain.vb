@@ -19,7 +19,7 @@ Public Class frmMain
     <System.STAThread()> _
     Public Shared Sub Main()
         ' Vide.dat is the empty database copied by MnuNewActivate. MDN.ini holds the recent files.
-        If Not IO.File.Exists(Application.StartupPath & "\Vide.dat") Or Not IO.File.Exists(Application.StartupPath & "\MDN.ini") Then
+        If Not IO.File.Exists(Application.StartupPath & CgNewDBFile) Or Not IO.File.Exists(Application.StartupPath & CgINIFile) Then
             ShowWarning("Des fichiers nécessaires à l'exécution sont manquants...")
             Application.Exit()
             Exit Sub
@@ -71,7 +71,7 @@ Public Class frmMain
                                     "", _
                                     VpPath, _
                                     VpPath.Capacity, _
-                                    Application.StartupPath & "\MDN.ini")
+                                    Application.StartupPath & CgINIFile)
             If VpPath.ToString <> "" Then
                 mnuFile.DropDownItems.Item(VpI).Text = (VpI - 1).ToString & " " & VpPath.ToString.Substring(VpPath.ToString.LastIndexOf("\") + 1)
                 mnuFile.DropDownItems.Item(VpI).Tag = VpPath.ToString
@@ -85,7 +85,7 @@ Public Class frmMain
                 WritePrivateProfileString("Recents", _
                                           (VpI - 1).ToString, _
                                           CType(mnuFile.DropDownItems.Item(VpI).Tag, String), _
-                                          Application.StartupPath & "\MDN.ini")
+                                          Application.StartupPath & CgINIFile)
             End If
         Next
     End Sub
@@ -102,8 +102,8 @@ Public Class frmMain
 
     Private Sub RecurPaste(ByVal VpNode As TreeNode, ByVal VpParent As TreeNode, ByVal VpCopyMat As Boolean)
         ' When subjects are not copied, only years, periods and blocks are recreated.
-        If VpNode.ImageIndex = 4 And VpCopyMat = False Then Exit Sub
-        If VpNode.ImageIndex = 4 Then
+        If VpNode.ImageIndex = EgTreeTypes.Matiere And VpCopyMat = False Then Exit Sub
+        If VpNode.ImageIndex = EgTreeTypes.Matiere Then
             PasteMarks(VpNode, VpParent)
         Else
             VgDBCommand.CommandText = "Insert Into " & CgTreeTypes(VpNode.ImageIndex) & " (RefId, Label) Values (" & VpParent.Tag & ", '" & VpNode.Text.Replace("'", "''") & "')"
@@ -133,7 +133,7 @@ Public Class frmMain
         ' This must run straight after the insert above, before any other insert into Matieres, or
         ' the wrong id is returned.
         Dim VpMatId As Integer = GetLastId("Matieres", VpDB) 'nouvel Id de la matière copiée...
-        AjouteNoeud(VpNode.Text, 4, VpMatId, VpNewParent) 'ajout du noeud à l'arborescence
+        AjouteNoeud(VpNode.Text, EgTreeTypes.Matiere, VpMatId, VpNewParent) 'ajout du noeud à l'arborescence
         VpDB.CommandText = "Select * From Notes Where RefId = " & VpMat.Id 'ajout éventuel des notes...
         VpDBReader = VpDB.ExecuteReader
         With VpDBReader
@@ -192,7 +192,7 @@ Public Class frmMain
 
     Private Sub LoadTvw()
         'Déclaration
-        Dim VpNode As New TreeNode("Tout", 0, 0)
+        Dim VpNode As New TreeNode("Tout", EgTreeTypes.Racine, EgTreeTypes.Racine)
 
         VpNode.Tag = 0
 
@@ -201,7 +201,7 @@ Public Class frmMain
 
         'Initialisation du treeview
         tvwUnite.Nodes.Add(VpNode)
-        LoadChildren(VpNode, 1)
+        LoadChildren(VpNode, EgTreeTypes.Annee)
         VpNode.Checked = True
         VpNode.Expand()
         GestCMenu(True, False, False, False, False, False)
@@ -217,7 +217,7 @@ Public Class frmMain
             Dim VpSql As String = "Select Label, Id From " & CgTreeTypes(VpType)
             ' Years are the only level not filtered by RefId: they hang under the root, whose Tag
             ' is 0.
-            If VpType >= 2 Then VpSql &= " Where " & CgTreeTypes(VpType) & ".RefId = " & VpNode.Tag
+            If VpType >= EgTreeTypes.Periode Then VpSql &= " Where " & CgTreeTypes(VpType) & ".RefId = " & VpNode.Tag
             VpSql &= " Order By Label"
 
             VgDBCommand.CommandText = VpSql
@@ -436,7 +436,7 @@ Public Class frmMain
         If dlgSave.ShowDialog() <> DialogResult.OK Then Exit Sub
         If dlgSave.FileName <> "" Then
             ' The existing file is overwritten with the empty template.
-            IO.File.Copy(Application.StartupPath & "\Vide.dat", dlgSave.FileName, True)
+            IO.File.Copy(Application.StartupPath & CgNewDBFile, dlgSave.FileName, True)
             ChargeDB(dlgSave.FileName)
         End If
     End Sub
@@ -451,7 +451,7 @@ Public Class frmMain
         If tvwUnite.SelectedNode Is Nothing Then
             ShowWarning("Aucun item sélectionné.")
             Exit Sub
-        ElseIf tvwUnite.SelectedNode.ImageIndex <> 1 Then
+        ElseIf tvwUnite.SelectedNode.ImageIndex <> EgTreeTypes.Annee Then
             ShowWarning("Vous ne pouvez effectuer des importations que sous une année.")
             Exit Sub
         End If
@@ -461,7 +461,7 @@ Public Class frmMain
         For Each VpFile As String In dlgOpen.FileNames
             Dim VpInfos As clsRunInfo
 
-            VpInfos = DBConnection("Provider=Microsoft.Jet.OLEDB.4.0;OLE DB Services=-1;Data Source=" & VpFile, VpDBSec, VpDBCommandSec, True)
+            VpInfos = DBConnection(CgStrConn & VpFile, VpDBSec, VpDBCommandSec, True)
 
             'Verification de la validité...
             If VpInfos.Version = EgVersion.Unknown Or VpInfos.Version = EgVersion.MDN_2005 Or VpInfos.Version = EgVersion.MDN_2005b Then
@@ -590,15 +590,15 @@ Public Class frmMain
             ' The tree level is the ImageIndex: 0 root, 1 year, 2 period, 3 block, 4 subject. Each
             ' level enables only adding the next level. Only subjects can open a folder.
             Select Case VpNode.ImageIndex
-                Case 1 'année
+                Case EgTreeTypes.Annee
                     GestCMenu(False, True, False, False)
-                Case 2 'période
+                Case EgTreeTypes.Periode
                     GestCMenu(False, False, True, False)
-                Case 3 'bloc
+                Case EgTreeTypes.Bloc
                     GestCMenu(False, False, False, True)
-                Case 4 'matière
+                Case EgTreeTypes.Matiere
                     GestCMenu(False, False, False, False, True, True)
-                Case 0 'racine
+                Case EgTreeTypes.Racine
                     GestCMenu(True, False, False, False, False)
                 Case Else
                     GestCMenu(False, False, False, False, False)
@@ -614,7 +614,7 @@ Public Class frmMain
     Private Sub TvwUniteAfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         If e.Node IsNot Nothing Then
             'remplissage du formulaire contenu si necessaire...
-            If e.Node.ImageIndex = 4 Then
+            If e.Node.ImageIndex = EgTreeTypes.Matiere Then
                 VgDBCommand.CommandText = "Select Coeff, Type, Code, HDDPath From Matieres Where Matieres.Id = " & CType(tvwUnite.SelectedNode.Tag, Integer)
                 VgDBReader = VgDBCommand.ExecuteReader
                 With VgDBReader
@@ -683,7 +683,7 @@ Public Class frmMain
         'Ajout d'une nouvelle année
         VgDBCommand.CommandText = "Insert Into Annees (Label) Values ('*" & Date.Now.Year.ToString & "*')"
         VgDBCommand.ExecuteNonQuery()
-        AjouteNoeud("*" & Date.Now.Year.ToString & "*", 1, GetLastId("Annees", VgDBCommand), tvwUnite.SelectedNode)
+        AjouteNoeud("*" & Date.Now.Year.ToString & "*", EgTreeTypes.Annee, GetLastId("Annees", VgDBCommand), tvwUnite.SelectedNode)
         tvwUnite.SelectedNode.Expand()
     End Sub
 
@@ -691,21 +691,21 @@ Public Class frmMain
         'ajout d'une période...
         VgDBCommand.CommandText = "Insert Into Periodes (RefId, Label) Values (" & CType(tvwUnite.SelectedNode.Tag, Integer) & ", '*Nouvelle Période*')"
         VgDBCommand.ExecuteNonQuery()
-        AjouteNoeud("*Nouvelle Période*", 2, GetLastId("Periodes", VgDBCommand), tvwUnite.SelectedNode)
+        AjouteNoeud("*Nouvelle Période*", EgTreeTypes.Periode, GetLastId("Periodes", VgDBCommand), tvwUnite.SelectedNode)
         tvwUnite.SelectedNode.Expand()
     End Sub
 
     Private Sub MnuAddBlocActivate(ByVal sender As Object, ByVal e As EventArgs) 'ajout d'un bloc...
         VgDBCommand.CommandText = "Insert Into Blocs (RefId, Label) Values (" & CType(tvwUnite.SelectedNode.Tag, Integer) & ", '*Nouveau Bloc*')"
         VgDBCommand.ExecuteNonQuery()
-        AjouteNoeud("*Nouveau Bloc*", 3, GetLastId("Blocs", VgDBCommand), tvwUnite.SelectedNode)
+        AjouteNoeud("*Nouveau Bloc*", EgTreeTypes.Bloc, GetLastId("Blocs", VgDBCommand), tvwUnite.SelectedNode)
         tvwUnite.SelectedNode.Expand()
     End Sub
 
     Private Sub MnuAddMatActivate(ByVal sender As Object, ByVal e As EventArgs) 'ajout d'une matière...
         VgDBCommand.CommandText = "Insert Into Matieres (RefId, Label, Coeff, Code) Values (" & CType(tvwUnite.SelectedNode.Tag, Integer) & ", '*Nouvelle Matière*', 1, '')"
         VgDBCommand.ExecuteNonQuery()
-        AjouteNoeud("*Nouvelle Matière*", 4, GetLastId("Matieres", VgDBCommand), tvwUnite.SelectedNode)
+        AjouteNoeud("*Nouvelle Matière*", EgTreeTypes.Matiere, GetLastId("Matieres", VgDBCommand), tvwUnite.SelectedNode)
         tvwUnite.SelectedNode.Expand()
     End Sub
 
@@ -722,7 +722,7 @@ Public Class frmMain
         Dim VpNode As TreeNode = tvwUnite.SelectedNode
 
         If VpNode IsNot Nothing Then
-            If VpNode.ImageIndex <> 4 Then
+            If VpNode.ImageIndex <> EgTreeTypes.Matiere Then
                 ShowWarning("Veuillez sélectionner dans l'arborescence la matière dans laquelle vous souhaitez ajouter une épreuve...")
             Else
                 ' A new mark defaults to 10 with coefficient 1, dated today as a short date
@@ -912,7 +912,7 @@ Public Class frmMain
         Else
             ' A subject is pasted directly with its marks. For higher levels the user chooses
             ' whether subjects are included.
-            If VmClipBoard.VmNode.ImageIndex = 4 Then
+            If VmClipBoard.VmNode.ImageIndex = EgTreeTypes.Matiere Then
                 PasteMarks(VmClipBoard.VmNode, tvwUnite.SelectedNode)
             Else
                 Dim VpbRes As Boolean = MessageBox.Show("Voulez-vous inclure aussi l'ensemble des matières et de leurs notes dans la copie ?", "Confirmation", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes

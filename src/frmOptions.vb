@@ -40,7 +40,7 @@ Public Class frmOptions
 				' Each public property of clsSettings becomes a key of the same name in section
 				' [Properties] of MDN.ini, which sits in the application folder. Renaming a
 				' property therefore leaves the old key unread.
-				WritePrivateProfileString("Properties", VpMember.Name, VpType.InvokeMember(VpMember.Name, Reflection.BindingFlags.GetProperty, Nothing, VgSettings, Nothing), Application.StartupPath & "\MDN.ini")
+				WritePrivateProfileString("Properties", VpMember.Name, VpType.InvokeMember(VpMember.Name, Reflection.BindingFlags.GetProperty, Nothing, VgSettings, Nothing), Application.StartupPath & CgINIFile)
 			End If
 		Next
 	End Sub
@@ -54,7 +54,7 @@ Public Class frmOptions
 		Dim VpSb As New System.Text.StringBuilder(512)
 		For Each VpMember In VpMembers
 			If VpMember.MemberType = Reflection.MemberTypes.Property Then
-				GetPrivateProfileString("Properties", VpMember.Name, "", VpSb, VpSb.Capacity, Application.StartupPath & "\MDN.ini")
+				GetPrivateProfileString("Properties", VpMember.Name, "", VpSb, VpSb.Capacity, Application.StartupPath & CgINIFile)
 				' A missing key or an empty value leaves the default from clsSettings in place.
 				If VpSb.ToString <> "" Then
 					VpType.InvokeMember(VpMember.Name, Reflection.BindingFlags.SetProperty, Nothing, VgSettings, New Object() {Matching(VpSb.ToString)})

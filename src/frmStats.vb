@@ -51,14 +51,14 @@ Partial Public Class frmStats
 		For Li = 1 To grdGlobal.RowsCount - 1
 			If Li <> VpMat Then
 				LmatType = grdGlobal.Item(Li, 3).Value
-				If LmatType = clsModule.CgMatTypes(0) Then
+				If LmatType = clsModule.CgMatTypes(clsModule.EgMatTypes.Standard) Then
 					VpPoints += grdGlobal.Item(Li, 1).Value * grdGlobal.Item(Li, 2).Value
 					VpCoeffs += grdGlobal.Item(Li, 1).Value
-				ElseIf LmatType = clsModule.CgMatTypes(1) Then
+				ElseIf LmatType = clsModule.CgMatTypes(clsModule.EgMatTypes.BonusSup) Then
 					If grdGlobal.Item(Li, 2).Value > 10 Then
 						VpPoints += grdGlobal.Item(Li, 1).Value * (grdGlobal.Item(Li, 2).Value - 10)
 					End If
-				ElseIf LmatType = clsModule.CgMatTypes(2) Then
+				ElseIf LmatType = clsModule.CgMatTypes(clsModule.EgMatTypes.BonusAbs) Then
 					' This type is added after the division, straight onto the final average.
 					LpMatSuppl += grdGlobal.Item(Li, 1).Value * grdGlobal.Item(Li, 2).Value
 				End If
@@ -83,7 +83,7 @@ Partial Public Class frmStats
 
 		For Li = 1 To grdGlobal.RowsCount - 1
 			' Third-type rows are left out of the deviation, the median and the quartiles.
-			If grdGlobal.Item(Li, 3).Value <> clsModule.CgMatTypes(2) Then
+			If grdGlobal.Item(Li, 3).Value <> clsModule.CgMatTypes(clsModule.EgMatTypes.BonusAbs) Then
 				LpSigma += (LpGen - grdGlobal.Item(Li, 2).Value) ^ 2
 				LpList.Add(CType(grdGlobal.Item(Li, 2).Value, Single))
 			End If
@@ -211,7 +211,7 @@ Partial Public Class frmStats
 			' Runs only with at least two subject rows below the header.
 			If grdGlobal.RowsCount > 2 Then
 				Select Case VpType
-					Case 0
+					Case clsModule.EgGraphType.Apport
 						.OpenData(COD.Values, grdGlobal.RowsCount - 1, 1)
 						For Li As Integer = 1 To grdGlobal.RowsCount - 1
 							Dim VpMoytemp, VpPointstemp As Single
@@ -239,7 +239,7 @@ Partial Public Class frmStats
 						.Chart3D = True
 						.Gallery = Gallery.Bar
 
-					Case 1
+					Case clsModule.EgGraphType.Coeffs
 						.OpenData(COD.Values, 1, grdGlobal.RowsCount - 1)
 						For Li As Integer = 1 To grdGlobal.RowsCount - 1
 							.Value(0, Li - 1) = grdGlobal.Item(Li, 1).Value
@@ -248,7 +248,7 @@ Partial Public Class frmStats
 						.Chart3D = True
 						.Gallery = Gallery.Pie
 
-					Case 2
+					Case clsModule.EgGraphType.Evolution
 						Dim VpNnotes As Integer = 0
 						Dim Lmat As clsMatiere
 						For Each Lmat In VmGlobal
