@@ -84,7 +84,7 @@ Public Class frmMain
             If mnuFile.DropDownItems.Item(VpI).Tag IsNot Nothing Then
                 WritePrivateProfileString("Recents", _
                                           (VpI - 1).ToString, _
-                                          CType(mnuFile.DropDownItems.Item(VpI).Tag, String), _
+                                          mnuFile.DropDownItems.Item(VpI).Tag, _
                                           Application.StartupPath & CgINIFile)
             End If
         Next
@@ -119,23 +119,23 @@ Public Class frmMain
 
     Private Sub PasteMarks(ByVal VpNode As TreeNode, ByVal VpNewParent As TreeNode)
         Dim VpMat As New clsMatiere(VpNode.Tag, -1, -1, "")
-        Dim VpDB As OleDbCommand
+        Dim VpDBCommand As OleDbCommand
         Dim VpDBReader As OleDbDataReader
         Dim VpRows As New ArrayList
         Dim VpCells() As Object
 
-        VpDB = VgDB.CreateCommand
-        VpDB.CommandType = CommandType.Text
+        VpDBCommand = VgDB.CreateCommand
+        VpDBCommand.CommandType = CommandType.Text
         ' Coeff.ToString gives "1,5" under a French culture. Jet SQL needs "1.5", or the comma
         ' would be read as a value separator.
-        VpDB.CommandText = "Insert Into Matieres (RefId, Label, Code, Coeff, Type) Values (" & VpNewParent.Tag & ", '" & VpNode.Text.Replace("'", "''") & "', '" & Replace(VpMat.CodeMat, "'", "''") & "', " & VpMat.Coeff.ToString.Replace(",", ".") & ", " & VpMat.TypeMat & ")" 'copie de la matière
-        VpDB.ExecuteNonQuery()
+        VpDBCommand.CommandText = "Insert Into Matieres (RefId, Label, Code, Coeff, Type) Values (" & VpNewParent.Tag & ", '" & VpNode.Text.Replace("'", "''") & "', '" & Replace(VpMat.CodeMat, "'", "''") & "', " & VpMat.Coeff.ToString.Replace(",", ".") & ", " & VpMat.TypeMat & ")" 'copie de la matière
+        VpDBCommand.ExecuteNonQuery()
         ' This must run straight after the insert above, before any other insert into Matieres, or
         ' the wrong id is returned.
-        Dim VpMatId As Integer = GetLastId("Matieres", VpDB) 'nouvel Id de la matière copiée...
+        Dim VpMatId As Integer = GetLastId("Matieres", VpDBCommand) 'nouvel Id de la matière copiée...
         AjouteNoeud(VpNode.Text, EgTreeTypes.Matiere, VpMatId, VpNewParent) 'ajout du noeud à l'arborescence
-        VpDB.CommandText = "Select * From Notes Where RefId = " & VpMat.Id 'ajout éventuel des notes...
-        VpDBReader = VpDB.ExecuteReader
+        VpDBCommand.CommandText = "Select * From Notes Where RefId = " & VpMat.Id 'ajout éventuel des notes...
+        VpDBReader = VpDBCommand.ExecuteReader
         With VpDBReader
             ReDim VpCells(.FieldCount - 1)
             Do While .Read
@@ -144,14 +144,14 @@ Public Class frmMain
             Loop
             .Close()
         End With
-        ' All rows are read and the reader closed before any insert, because the same command VpDB
-        ' runs the inserts below.
+        ' All rows are read and the reader closed before any insert, because the same command
+        ' VpDBCommand runs the inserts below.
         For Each VpCells In VpRows
             ' Cells are taken by position from Select *, so this depends on the column order of
             ' Notes. Cells 0 and 1 are not copied, and RefId becomes the new subject's id.
             ' Decimals get a dot so that a French "12,5" does not split into two SQL values.
-            VpDB.CommandText = "Insert Into Notes (RefId, Label, [Type], [Value], Coeff, [Date], DateR, Arrondi, Commentaire, Corrige, Copie) Values (" & VpMatId & ", '" & VpCells(2).ToString.Replace("'", "''") & "', " & VpCells(3) & ", " & VpCells(4).ToString.Replace(",", ".") & ", " & VpCells(5).ToString.Replace(",", ".") & ", '" & VpCells(6).ToString.Replace("'", "''") & "', '" & VpCells(7).ToString.Replace("'", "''") & "', " & VpCells(8) & ", '" & VpCells(9).ToString.Replace("'", "''") & "', " & VpCells(10) & ", " & VpCells(11) & ")"
-            VpDB.ExecuteNonQuery()
+            VpDBCommand.CommandText = "Insert Into Notes (RefId, Label, [Type], [Value], Coeff, [Date], DateR, Arrondi, Commentaire, Corrige, Copie) Values (" & VpMatId & ", '" & VpCells(2).ToString.Replace("'", "''") & "', " & VpCells(3) & ", " & VpCells(4).ToString.Replace(",", ".") & ", " & VpCells(5).ToString.Replace(",", ".") & ", '" & VpCells(6).ToString.Replace("'", "''") & "', '" & VpCells(7).ToString.Replace("'", "''") & "', " & VpCells(8) & ", '" & VpCells(9).ToString.Replace("'", "''") & "', " & VpCells(10) & ", " & VpCells(11) & ")"
+            VpDBCommand.ExecuteNonQuery()
         Next
     End Sub
 
@@ -446,7 +446,7 @@ Public Class frmMain
         Dim VpDBCommandSec As New OleDbCommand
         Dim VpDBReader As OleDbDataReader
         Dim VpMatiere() As String
-        Dim VpInt As Integer
+        Dim VpMatId As Integer
 
         If tvwUnite.SelectedNode Is Nothing Then
             ShowWarning("Aucun item sélectionné.")
@@ -471,7 +471,7 @@ Public Class frmMain
             End If
 
             'Création d'une période
-            VgDBCommand.CommandText = "Insert Into Periodes (RefId, Label) Values (" & CType(tvwUnite.SelectedNode.Tag, Integer) & ",'" & VpFile.Substring(dlgOpen.FileName.LastIndexOf("\") + 1).Replace("'", "''") & "')"
+            VgDBCommand.CommandText = "Insert Into Periodes (RefId, Label) Values (" & tvwUnite.SelectedNode.Tag & ",'" & VpFile.Substring(dlgOpen.FileName.LastIndexOf("\") + 1).Replace("'", "''") & "')"
             VgDBCommand.ExecuteNonQuery()
             'Création d'un bloc
             VgDBCommand.CommandText = "Insert Into Blocs (RefId, Label) Values (" & GetLastId("Periodes", VgDBCommand) & ", '*Nouveau Bloc*')"
@@ -517,7 +517,7 @@ Public Class frmMain
 
                 VgDBCommand.CommandText = "Select Id From Matieres Where Matieres.RefId = " & VpBlocId & " And Matieres.Label = '" & VpMat.Replace("'", "''") & "'"
 
-                VpInt = VgDBCommand.ExecuteScalar
+                VpMatId = VgDBCommand.ExecuteScalar
 
                 'Sélection des notes
                 If VpInfos.Version = EgVersion.MDN_1 Then
@@ -534,11 +534,11 @@ Public Class frmMain
                         ' MDN_1 files have only Note and CoeffNote. Later formats add Arrondi,
                         ' Commentaire and Date. DateR is always left empty.
                         If VpInfos.Version = EgVersion.MDN_1 Then
-                            VgDBCommand.CommandText = "Insert Into Notes (RefId, Label, Type, [Value], Coeff, [Date], DateR, Arrondi, Commentaire) Values (" & VpInt & ", 'Epreuve', 0, " & CStr(.GetFloat(0)).Replace(",", ".") & ", " & CStr(.GetFloat(1)).Replace(",", ".") & ", '', '', False, '')"
+                            VgDBCommand.CommandText = "Insert Into Notes (RefId, Label, Type, [Value], Coeff, [Date], DateR, Arrondi, Commentaire) Values (" & VpMatId & ", 'Epreuve', 0, " & CStr(.GetFloat(0)).Replace(",", ".") & ", " & CStr(.GetFloat(1)).Replace(",", ".") & ", '', '', False, '')"
                         Else
                             ' Arrondi is read as an integer and turned into a Boolean, which is
                             ' concatenated as True or False for Jet.
-                            VgDBCommand.CommandText = "Insert Into Notes (RefId, Label, Type, [Value], Coeff, [Date], DateR, Arrondi, Commentaire) Values (" & VpInt & ", 'Epreuve', 0, " & CStr(.GetFloat(0)).Replace(",", ".") & ", " & CStr(.GetFloat(1)).Replace(",", ".") & ", '" & .GetString(4).Replace("'", "''") & "', '', " & CBool(.GetInt16(2)) & ", '" & .GetString(3).ToString.Replace("'", "''") & "')"
+                            VgDBCommand.CommandText = "Insert Into Notes (RefId, Label, Type, [Value], Coeff, [Date], DateR, Arrondi, Commentaire) Values (" & VpMatId & ", 'Epreuve', 0, " & CStr(.GetFloat(0)).Replace(",", ".") & ", " & CStr(.GetFloat(1)).Replace(",", ".") & ", '" & .GetString(4).Replace("'", "''") & "', '', " & CBool(.GetInt16(2)) & ", '" & .GetString(3).ToString.Replace("'", "''") & "')"
                         End If
                         VgDBCommand.ExecuteNonQuery()
                     Loop
@@ -615,7 +615,7 @@ Public Class frmMain
         If e.Node IsNot Nothing Then
             'remplissage du formulaire contenu si necessaire...
             If e.Node.ImageIndex = EgTreeTypes.Matiere Then
-                VgDBCommand.CommandText = "Select Coeff, Type, Code, HDDPath From Matieres Where Matieres.Id = " & CType(tvwUnite.SelectedNode.Tag, Integer)
+                VgDBCommand.CommandText = "Select Coeff, Type, Code, HDDPath From Matieres Where Matieres.Id = " & tvwUnite.SelectedNode.Tag
                 VgDBReader = VgDBCommand.ExecuteReader
                 With VgDBReader
                     .Read()
@@ -689,21 +689,21 @@ Public Class frmMain
 
     Private Sub MnuAddPeriodeActivate(ByVal sender As Object, ByVal e As EventArgs)
         'ajout d'une période...
-        VgDBCommand.CommandText = "Insert Into Periodes (RefId, Label) Values (" & CType(tvwUnite.SelectedNode.Tag, Integer) & ", '*Nouvelle Période*')"
+        VgDBCommand.CommandText = "Insert Into Periodes (RefId, Label) Values (" & tvwUnite.SelectedNode.Tag & ", '*Nouvelle Période*')"
         VgDBCommand.ExecuteNonQuery()
         AjouteNoeud("*Nouvelle Période*", EgTreeTypes.Periode, GetLastId("Periodes", VgDBCommand), tvwUnite.SelectedNode)
         tvwUnite.SelectedNode.Expand()
     End Sub
 
     Private Sub MnuAddBlocActivate(ByVal sender As Object, ByVal e As EventArgs) 'ajout d'un bloc...
-        VgDBCommand.CommandText = "Insert Into Blocs (RefId, Label) Values (" & CType(tvwUnite.SelectedNode.Tag, Integer) & ", '*Nouveau Bloc*')"
+        VgDBCommand.CommandText = "Insert Into Blocs (RefId, Label) Values (" & tvwUnite.SelectedNode.Tag & ", '*Nouveau Bloc*')"
         VgDBCommand.ExecuteNonQuery()
         AjouteNoeud("*Nouveau Bloc*", EgTreeTypes.Bloc, GetLastId("Blocs", VgDBCommand), tvwUnite.SelectedNode)
         tvwUnite.SelectedNode.Expand()
     End Sub
 
     Private Sub MnuAddMatActivate(ByVal sender As Object, ByVal e As EventArgs) 'ajout d'une matière...
-        VgDBCommand.CommandText = "Insert Into Matieres (RefId, Label, Coeff, Code) Values (" & CType(tvwUnite.SelectedNode.Tag, Integer) & ", '*Nouvelle Matière*', 1, '')"
+        VgDBCommand.CommandText = "Insert Into Matieres (RefId, Label, Coeff, Code) Values (" & tvwUnite.SelectedNode.Tag & ", '*Nouvelle Matière*', 1, '')"
         VgDBCommand.ExecuteNonQuery()
         AjouteNoeud("*Nouvelle Matière*", EgTreeTypes.Matiere, GetLastId("Matieres", VgDBCommand), tvwUnite.SelectedNode)
         tvwUnite.SelectedNode.Expand()
@@ -790,7 +790,7 @@ Public Class frmMain
 
     Private Sub LnkForceClick(ByVal sender As Object, ByVal e As EventArgs)
         'action sur le lien pour forcer une moyenne...
-        Dim VpMat As New clsMatiere(CType(tvwUnite.SelectedNode.Tag, Integer), -1, -1, "")
+        Dim VpMat As New clsMatiere(tvwUnite.SelectedNode.Tag, -1, -1, "")
         Dim VpTotal As Single = 0
         Dim VpCoef As Single = 0
 
@@ -833,7 +833,6 @@ Public Class frmMain
 #Region " Gestion du drag & drop "
 
     Private Sub TvwUniteItemDrag(ByVal sender As Object, ByVal e As ItemDragEventArgs)
-        Dim VpNode As TreeNode = CType(e.Item, TreeNode)
         tvwUnite.DoDragDrop(e.Item, DragDropEffects.Move)
     End Sub
     Private Sub TvwUniteDragEnter(ByVal sender As Object, ByVal e As DragEventArgs)
@@ -915,8 +914,8 @@ Public Class frmMain
             If VmClipBoard.VmNode.ImageIndex = EgTreeTypes.Matiere Then
                 PasteMarks(VmClipBoard.VmNode, tvwUnite.SelectedNode)
             Else
-                Dim VpbRes As Boolean = MessageBox.Show("Voulez-vous inclure aussi l'ensemble des matières et de leurs notes dans la copie ?", "Confirmation", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes
-                RecurPaste(VmClipBoard.VmNode, tvwUnite.SelectedNode, VpbRes)
+                Dim VpCopyMat As Boolean = MessageBox.Show("Voulez-vous inclure aussi l'ensemble des matières et de leurs notes dans la copie ?", "Confirmation", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes
+                RecurPaste(VmClipBoard.VmNode, tvwUnite.SelectedNode, VpCopyMat)
             End If
         End If
     End Sub

@@ -83,7 +83,7 @@ Public Class frmSearch
 			' The search stops at the first item whose Tag equals the note Id.
 			If VpItem.Tag = VpId Then
 				VpItem.Selected = true
-				VMOwner.BtNoteActivate(Nothing, Nothing)
+				VmOwner.BtNoteActivate(Nothing, Nothing)
 				return
 			End If
 		Next

@@ -40,16 +40,16 @@ Partial Public Class frmStats
 	End Function
 
 	''' <summary>
-	''' VpPoints and VpCoeffs are added to, never reset, so callers pass them at zero. VpMat is
-	''' a grid row index, not an Id; the default -1 leaves every row in.
+	''' VpPoints and VpCoeffs are added to, never reset, so callers pass them at zero. VpExcludeRow
+	''' is the grid row left out; the default -1 leaves every row in.
 	''' </summary>
-	Private Sub MoyGen(ByRef VpPoints As Single, ByRef VpCoeffs As Single, ByRef VpGen As Single, Optional ByVal VpMat As Integer = -1)
+	Private Sub MoyGen(ByRef VpPoints As Single, ByRef VpCoeffs As Single, ByRef VpGen As Single, Optional ByVal VpExcludeRow As Integer = -1)
 
 		Dim Li As Integer
 		Dim LpMatSuppl As Single = 0
 		Dim LmatType As Object
 		For Li = 1 To grdGlobal.RowsCount - 1
-			If Li <> VpMat Then
+			If Li <> VpExcludeRow Then
 				LmatType = grdGlobal.Item(Li, 3).Value
 				If LmatType = clsModule.CgMatTypes(clsModule.EgMatTypes.Standard) Then
 					VpPoints += grdGlobal.Item(Li, 1).Value * grdGlobal.Item(Li, 2).Value
